@@ -1,0 +1,58 @@
+' Stand-in for the phone's Pocket Outlook message store: one text message, a line of its
+' folder's file.
+Imports System.Globalization
+
+Public Class SmsMessage
+    Private ReadOnly file As String
+    Private ReadOnly line As String
+    Private ReadOnly fields() As String = {"", "", ""}
+    Private deleted As Boolean
+
+    Public Sub New()
+    End Sub
+
+    Friend Sub New(ByVal file As String, ByVal line As String)
+        Me.file = file
+        Me.line = line
+        Me.fields = line.Split(New Char() {ControlChars.Tab}, 3)
+    End Sub
+
+    Public ReadOnly Property Received() As DateTime
+        Get
+            Return DateTime.ParseExact(fields(0), "yyyy-MM-dd HH:mm", CultureInfo.InvariantCulture)
+        End Get
+    End Property
+
+    ''' <summary>The sender, for a message of the Inbox.</summary>
+    Public ReadOnly Property From() As String
+        Get
+            Return fields(1)
+        End Get
+    End Property
+
+    ''' <summary>The recipient, for a message of Sent Items.</summary>
+    Public ReadOnly Property [To]() As String
+        Get
+            Return fields(1)
+        End Get
+    End Property
+
+    Public ReadOnly Property Body() As String
+        Get
+            Return fields(2)
+        End Get
+    End Property
+
+    ''' <summary>Removes this message's line from its folder's file.</summary>
+    Public Sub Delete()
+        If deleted OrElse file Is Nothing Then Return
+        Dim lines As New List(Of String)(IO.File.ReadAllLines(file))
+        lines.Remove(line)
+        IO.File.WriteAllLines(file, lines.ToArray())
+        deleted = True
+    End Sub
+
+    ''' <summary>Saves the message; its fields are read-only, and a deleted message stays deleted.</summary>
+    Public Sub Update()
+    End Sub
+End Class
