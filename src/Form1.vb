@@ -33,9 +33,9 @@ Public Class Form1
             .Columns.Add("", 0, HorizontalAlignment.Left)
             ' With the form 240 wide, each column gets (240 - 43) / 3 = 65.67, rounded to 66 on
             ' conversion.
-            .Columns.Add("From", (Width - 43) / 3, HorizontalAlignment.Left)
-            .Columns.Add("Date", (Width - 43) / 3, HorizontalAlignment.Left)
-            .Columns.Add("Message", (Width - 43) / 3, HorizontalAlignment.Left)
+            .Columns.Add("From", CInt((Width - 43) / 3), HorizontalAlignment.Left)
+            .Columns.Add("Date", CInt((Width - 43) / 3), HorizontalAlignment.Left)
+            .Columns.Add("Message", CInt((Width - 43) / 3), HorizontalAlignment.Left)
             .Items.Clear()
         End With
 
