@@ -8,6 +8,13 @@ Public Class Form1
     Declare Sub DebugMode Lib "DynRilDll.dll" (ByVal state As Boolean)
     Declare Function SetRadioStatus Lib "DynRilDll.dll" (ByRef pdwStatus As Long) As Int32
 
+    ''' <summary>
+    ''' Sends the program to the background; it keeps running and can be brought back.
+    ''' </summary>
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        WindowState = FormWindowState.Minimized
+    End Sub
+
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Application.Exit()
     End Sub
