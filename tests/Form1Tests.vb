@@ -123,28 +123,21 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ExitClosesTheForms()
-        ' Exit ends the message loop that the program runs; a stuck loop is closed after 5 s.
-        Dim timedOut As Boolean
-        Dim timer As New Timer With {.Interval = 50}
+        ' Exit ends the message loop that the program runs; were the form still open at the second
+        ' tick, the test closes it and fails.
+        Dim ticks As Integer
+        Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick,
             Sub()
-                timer.Stop()
-                form.MenuItem3.PerformClick()
-            End Sub
-        Dim fallback As New Timer With {.Interval = 5000}
-        AddHandler fallback.Tick,
-            Sub()
-                timedOut = True
-                form.Close()
+                ticks += 1
+                If ticks = 1 Then form.MenuItem3.PerformClick() Else form.Close()
             End Sub
         timer.Start()
-        fallback.Start()
 
         Application.Run(form)
 
-        fallback.Dispose()
         timer.Dispose()
-        Assert.False(timedOut)
+        Assert.Equal(1, ticks)
         Assert.Empty(Application.OpenForms)
     End Sub
 
