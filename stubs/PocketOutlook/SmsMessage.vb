@@ -6,7 +6,6 @@ Public Class SmsMessage
     Private ReadOnly file As String
     Private ReadOnly line As String
     Private ReadOnly fields() As String = {"", "", ""}
-    Private deleted As Boolean
 
     Public Sub New()
     End Sub
@@ -45,11 +44,9 @@ Public Class SmsMessage
 
     ''' <summary>Removes this message's line from its folder's file.</summary>
     Public Sub Delete()
-        If deleted OrElse file Is Nothing Then Return
         Dim lines As New List(Of String)(IO.File.ReadAllLines(file))
         lines.Remove(line)
         IO.File.WriteAllLines(file, lines.ToArray())
-        deleted = True
     End Sub
 
     ''' <summary>Saves the message; its fields are read-only, and a deleted message stays deleted.</summary>
