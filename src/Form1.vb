@@ -49,9 +49,14 @@ Public Class Form1
     End Sub
 
     Private Sub DateTimePicker1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
-        ' A future cut-off would match every message, so it is pulled back to yesterday.
+        ' A future cut-off would match every message, so it is pulled back to yesterday. A loaded
+        ' list is loaded again, so it shows what Purge will delete at the new cut-off.
         If DateTimePicker1.Value > Now Then
             DateTimePicker1.Value = Now.AddDays(-1)
+        ElseIf MenuItem7.Checked Then
+            MenuItem7_Click(sender, e)
+        ElseIf MenuItem8.Checked Then
+            MenuItem8_Click(sender, e)
         End If
     End Sub
 
@@ -83,42 +88,48 @@ Public Class Form1
             Dim out As New OutlookSession
             Dim sms As New InTheHand.WindowsMobile.PocketOutlook.SmsMessage
             Dim deleted As Integer = 0
-            ' Inbox is used only when the inbox Load item is checked; otherwise Sent Items is
-            ' used.
+            ' Only the folder that was loaded is purged; with none loaded, nothing is deleted.
+            Try
             If MenuItem7.Checked = True Then
-                For Each sms In out.SmsAccount.Inbox
-                    ' Strict less-than keeps messages received exactly at the cut-off. The folder
-                    ' is read again here, so the current picker value decides what is deleted, not
-                    ' the rows shown in the list.
+                ' The folder is copied first, as deleting changes it while it is walked.
+                For Each sms In out.SmsAccount.Inbox.ToArray()
+                    ' Strict less-than keeps messages received exactly at the cut-off, the one that
+                    ' the list shows, as changing the picker loads the list again.
                     If sms.Received < DateTimePicker1.Value Then
                         exportContent = exportContent & vbCrLf & sms.Received.ToString & "-" & sms.From.ToString & "-" & sms.Body
                         ' Each call rewrites the whole file with all text gathered so far, so
                         ' after the loop it holds every message deleted in this run and nothing
-                        ' from earlier runs.
-                        SaveTextToFile(exportContent, "\My Documents\SMS_Purge.txt")
+                        ' from earlier runs. A message whose copy cannot be saved is not deleted.
+                        If Not SaveTextToFile(exportContent, "\My Documents\SMS_Purge.txt", ErrorMessage) Then
+                            MsgBox(ErrorMessage)
+                            Exit For
+                        End If
                         sms.Delete()
-                        sms.Update()
                         deleted = deleted + 1
                     End If
                 Next
-            Else
-                For Each sms In out.SmsAccount.SentItems
+            ElseIf MenuItem8.Checked = True Then
+                For Each sms In out.SmsAccount.SentItems.ToArray()
                     If sms.Received < DateTimePicker1.Value Then
                         ' The second field is the recipient rather than the sender.
                         exportContent = exportContent & vbCrLf & sms.Received.ToString & "-" & sms.To.ToString & "-" & sms.Body
-                        SaveTextToFile(exportContent, "\My Documents\SMS_Purge.txt")
+                        If Not SaveTextToFile(exportContent, "\My Documents\SMS_Purge.txt", ErrorMessage) Then
+                            MsgBox(ErrorMessage)
+                            Exit For
+                        End If
                         sms.Delete()
-                        sms.Update()
                         deleted = deleted + 1
                     End If
                 Next
             End If
+            Finally
             out.Dispose()
 
             status = 1
             SetRadioStatus(status)
 
             NetworkDeinit()
+            End Try
             ListView1.Items.Clear()
             MsgBox("Successfully Deleted " & deleted & " SMS(s)" & vbCrLf & "MANUALLY TURN ON YOUR PHONE'S RADIO")
             MsgBox("A Copy of the Deleted SMS is saved in your" & vbCrLf & "\My Documents\SMS_Purge.txt")
@@ -127,17 +138,19 @@ Public Class Form1
 
     End Sub
     ''' <summary>
-    ''' Returns False instead of throwing when the file cannot be opened or written.
+    ''' Returns False instead of throwing when the file cannot be opened or written, with the
+    ''' error's message in ErrInfo.
     ''' </summary>
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
 
         Try
-            Dim objReader As New StreamWriter(FullPath)
+            Using objReader As New StreamWriter(FullPath)
 
             objReader.Write(strData)
 
             objReader.Close()
+            End Using
 
             bAns = True
 

@@ -88,6 +88,48 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub PurgeDeletesOnlyTheListedMessages()
+        Directory.CreateDirectory("\My Documents")
+        Dim sentItems As String = File.ReadAllText(Path.Combine(store, "SentItems.txt"))
+
+        ' With no folder loaded the list is empty, and so is the purge.
+        Using dialogs As New Dialogs(DialogResult.Yes)
+            form.MenuItem5.PerformClick()
+            Assert.StartsWith("Successfully Deleted 0 SMS(s)", dialogs.Texts(2))
+        End Using
+        Assert.Equal(sentItems, File.ReadAllText(Path.Combine(store, "SentItems.txt")))
+
+        ' Moving the cut-off back after a load lists, and purges, only the older message.
+        form.MenuItem7.PerformClick()
+        form.DateTimePicker1.Value = Today.AddDays(-10)
+        Assert.Equal({"first old"}, Column(3))
+        Using dialogs As New Dialogs(DialogResult.Yes)
+            form.MenuItem5.PerformClick()
+        End Using
+        Assert.Equal({Message(-2, "+15550002", "second old"), Message(0, "+15550003", "new")}, File.ReadAllLines(Path.Combine(store, "Inbox.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub PurgeKeepsMessagesWhoseCopyCannotBeSaved()
+        Dim copy As String = "\My Documents\SMS_Purge.txt"
+        Dim inbox As String = File.ReadAllText(Path.Combine(store, "Inbox.txt"))
+        File.Delete(copy)
+        Directory.CreateDirectory(copy)
+        form.MenuItem7.PerformClick()
+
+        Try
+            Using dialogs As New Dialogs(DialogResult.Yes)
+                form.MenuItem5.PerformClick()
+                Assert.Equal(5, dialogs.Texts.Count)
+                Assert.StartsWith("Successfully Deleted 0 SMS(s)", dialogs.Texts(3))
+            End Using
+        Finally
+            Directory.Delete(copy)
+        End Try
+        Assert.Equal(inbox, File.ReadAllText(Path.Combine(store, "Inbox.txt")))
+    End Sub
+
+    <Fact>
     Public Sub SaveTextToFileReturnsFalseWhenTheFolderIsMissing()
         Assert.False(form.SaveTextToFile("text", Path.Combine(store, "missing", "SMS_Purge.txt")))
     End Sub
