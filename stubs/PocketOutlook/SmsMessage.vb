@@ -48,8 +48,4 @@ Public Class SmsMessage
         lines.Remove(line)
         IO.File.WriteAllLines(file, lines.ToArray())
     End Sub
-
-    ''' <summary>Saves the message; its fields are read-only, and a deleted message stays deleted.</summary>
-    Public Sub Update()
-    End Sub
 End Class
