@@ -1,4 +1,4 @@
-Imports system.IO
+Imports System.IO
 Imports System.Runtime.InteropServices
 Imports InTheHand.WindowsMobile.PocketOutlook
 
@@ -81,7 +81,7 @@ Public Class Form1
 
             ' The radio is switched off (status 0) before any message is read or deleted.
             Dim Status As Long = 0
-            SetRadioStatus(status)
+            SetRadioStatus(Status)
 
             Dim exportContent As String = ""
 
@@ -125,8 +125,8 @@ Public Class Form1
             Finally
             out.Dispose()
 
-            status = 1
-            SetRadioStatus(status)
+            Status = 1
+            SetRadioStatus(Status)
 
             NetworkDeinit()
             End Try
