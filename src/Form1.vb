@@ -90,45 +90,45 @@ Public Class Form1
             Dim deleted As Integer = 0
             ' Only the folder that was loaded is purged; with none loaded, nothing is deleted.
             Try
-            If MenuItem7.Checked = True Then
-                ' The folder is copied first, as deleting changes it while it is walked.
-                For Each sms In out.SmsAccount.Inbox.ToArray()
-                    ' Strict less-than keeps messages received exactly at the cut-off, the one that
-                    ' the list shows, as changing the picker loads the list again.
-                    If sms.Received < DateTimePicker1.Value Then
-                        exportContent = exportContent & vbCrLf & sms.Received.ToString & "-" & sms.From.ToString & "-" & sms.Body
-                        ' Each call rewrites the whole file with all text gathered so far, so
-                        ' after the loop it holds every message deleted in this run and nothing
-                        ' from earlier runs. A message whose copy cannot be saved is not deleted.
-                        If Not SaveTextToFile(exportContent, "\My Documents\SMS_Purge.txt", ErrorMessage) Then
-                            MsgBox(ErrorMessage)
-                            Exit For
+                If MenuItem7.Checked = True Then
+                    ' The folder is copied first, as deleting changes it while it is walked.
+                    For Each sms In out.SmsAccount.Inbox.ToArray()
+                        ' Strict less-than keeps messages received exactly at the cut-off, the one
+                        ' that the list shows, as changing the picker loads the list again.
+                        If sms.Received < DateTimePicker1.Value Then
+                            exportContent = exportContent & vbCrLf & sms.Received.ToString & "-" & sms.From.ToString & "-" & sms.Body
+                            ' Each call rewrites the whole file with all text gathered so far, so
+                            ' after the loop it holds every message deleted in this run and nothing
+                            ' from earlier runs. A message whose copy cannot be saved is not deleted.
+                            If Not SaveTextToFile(exportContent, "\My Documents\SMS_Purge.txt", ErrorMessage) Then
+                                MsgBox(ErrorMessage)
+                                Exit For
+                            End If
+                            sms.Delete()
+                            deleted = deleted + 1
                         End If
-                        sms.Delete()
-                        deleted = deleted + 1
-                    End If
-                Next
-            ElseIf MenuItem8.Checked = True Then
-                For Each sms In out.SmsAccount.SentItems.ToArray()
-                    If sms.Received < DateTimePicker1.Value Then
-                        ' The second field is the recipient rather than the sender.
-                        exportContent = exportContent & vbCrLf & sms.Received.ToString & "-" & sms.To.ToString & "-" & sms.Body
-                        If Not SaveTextToFile(exportContent, "\My Documents\SMS_Purge.txt", ErrorMessage) Then
-                            MsgBox(ErrorMessage)
-                            Exit For
+                    Next
+                ElseIf MenuItem8.Checked = True Then
+                    For Each sms In out.SmsAccount.SentItems.ToArray()
+                        If sms.Received < DateTimePicker1.Value Then
+                            ' The second field is the recipient rather than the sender.
+                            exportContent = exportContent & vbCrLf & sms.Received.ToString & "-" & sms.To.ToString & "-" & sms.Body
+                            If Not SaveTextToFile(exportContent, "\My Documents\SMS_Purge.txt", ErrorMessage) Then
+                                MsgBox(ErrorMessage)
+                                Exit For
+                            End If
+                            sms.Delete()
+                            deleted = deleted + 1
                         End If
-                        sms.Delete()
-                        deleted = deleted + 1
-                    End If
-                Next
-            End If
+                    Next
+                End If
             Finally
-            out.Dispose()
+                out.Dispose()
 
-            Status = 1
-            SetRadioStatus(Status)
+                Status = 1
+                SetRadioStatus(Status)
 
-            NetworkDeinit()
+                NetworkDeinit()
             End Try
             ListView1.Items.Clear()
             MsgBox("Successfully Deleted " & deleted & " SMS(s)" & vbCrLf & "MANUALLY TURN ON YOUR PHONE'S RADIO")
@@ -147,9 +147,9 @@ Public Class Form1
         Try
             Using objReader As New StreamWriter(FullPath)
 
-            objReader.Write(strData)
+                objReader.Write(strData)
 
-            objReader.Close()
+                objReader.Close()
             End Using
 
             bAns = True
