@@ -66,10 +66,10 @@ Public Class Form1
     ''' </summary>
     Private Sub MenuItem5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
 
-        Dim ErrorStatus As Integer
+        Dim Answer As Integer
         Dim ErrorMessage As String
-        ErrorStatus = MsgBox("Delete the SMS in the LIST?", vbYesNo)
-        If ErrorStatus = vbYes Then
+        Answer = MsgBox("Delete the SMS in the LIST?", vbYesNo)
+        If Answer = vbYes Then
 
 
             MsgBox("Your Phone's RADIO will be turned off while sms is being purged")
@@ -85,14 +85,14 @@ Public Class Form1
 
             Dim exportContent As String = ""
 
-            Dim out As New OutlookSession
+            Dim outlook As New OutlookSession
             Dim sms As New InTheHand.WindowsMobile.PocketOutlook.SmsMessage
             Dim deleted As Integer = 0
             ' Only the folder that was loaded is purged; with none loaded, nothing is deleted.
             Try
                 If MenuItem7.Checked = True Then
                     ' The folder is copied first, as deleting changes it while it is walked.
-                    For Each sms In out.SmsAccount.Inbox.ToArray()
+                    For Each sms In outlook.SmsAccount.Inbox.ToArray()
                         ' Strict less-than keeps messages received exactly at the cut-off, the one
                         ' that the list shows, as changing the picker loads the list again.
                         If sms.Received < DateTimePicker1.Value Then
@@ -109,7 +109,7 @@ Public Class Form1
                         End If
                     Next
                 ElseIf MenuItem8.Checked = True Then
-                    For Each sms In out.SmsAccount.SentItems.ToArray()
+                    For Each sms In outlook.SmsAccount.SentItems.ToArray()
                         If sms.Received < DateTimePicker1.Value Then
                             ' The second field is the recipient rather than the sender.
                             exportContent = exportContent & vbCrLf & sms.Received.ToString & "-" & sms.To.ToString & "-" & sms.Body
@@ -123,7 +123,7 @@ Public Class Form1
                     Next
                 End If
             Finally
-                out.Dispose()
+                outlook.Dispose()
 
                 Status = 1
                 SetRadioStatus(Status)
@@ -145,11 +145,11 @@ Public Class Form1
         Dim bAns As Boolean = False
 
         Try
-            Using objReader As New StreamWriter(FullPath)
+            Using objWriter As New StreamWriter(FullPath)
 
-                objReader.Write(strData)
+                objWriter.Write(strData)
 
-                objReader.Close()
+                objWriter.Close()
             End Using
 
             bAns = True
