@@ -86,7 +86,7 @@ Public Class Form1
             Dim exportContent As String = ""
 
             Dim outlook As New OutlookSession
-            Dim sms As New InTheHand.WindowsMobile.PocketOutlook.SmsMessage
+            Dim sms As InTheHand.WindowsMobile.PocketOutlook.SmsMessage
             Dim deleted As Integer = 0
             ' Only the folder that was loaded is purged; with none loaded, nothing is deleted.
             Try
@@ -148,8 +148,6 @@ Public Class Form1
             Using objWriter As New StreamWriter(FullPath)
 
                 objWriter.Write(strData)
-
-                objWriter.Close()
             End Using
 
             bAns = True
@@ -178,8 +176,7 @@ Public Class Form1
         MenuItem8.Checked = False
         ListView1.Items.Clear()
         Dim outlook As New OutlookSession
-        Dim sms As New InTheHand.WindowsMobile.PocketOutlook.SmsMessage
-        Dim deleted As Integer = 0
+        Dim sms As InTheHand.WindowsMobile.PocketOutlook.SmsMessage
         Dim li As ListViewItem
         For Each sms In outlook.SmsAccount.Inbox
             If sms.Received < DateTimePicker1.Value Then
@@ -202,8 +199,7 @@ Public Class Form1
         MenuItem8.Checked = True
         ListView1.Items.Clear()
         Dim outlook As New OutlookSession
-        Dim sms As New InTheHand.WindowsMobile.PocketOutlook.SmsMessage
-        Dim deleted As Integer = 0
+        Dim sms As InTheHand.WindowsMobile.PocketOutlook.SmsMessage
         Dim li As ListViewItem
         For Each sms In outlook.SmsAccount.SentItems
             If sms.Received < DateTimePicker1.Value Then

@@ -5,10 +5,7 @@ Imports System.Globalization
 Public Class SmsMessage
     Private ReadOnly file As String
     Private ReadOnly line As String
-    Private ReadOnly fields() As String = {"", "", ""}
-
-    Public Sub New()
-    End Sub
+    Private ReadOnly fields() As String
 
     Friend Sub New(ByVal file As String, ByVal line As String)
         Me.file = file
